@@ -1343,11 +1343,12 @@ Private Shared Function mciSendString(ByVal command As String, ByVal buffer As S
             MsgBox1 = MsgBox("Is This URL Delete OK?", MsgBoxStyle.Exclamation + MsgBoxStyle.YesNo, "Delete URL?")
             If MsgBox1 = MsgBoxResult.Yes Then
                 Dim IntKeta As Integer = ComboBoxXlxName.SelectedIndex
+                ' The URL is taken before the name is removed, because removing the selected name
+                ' may move the selection of both lists.
+                Dim ObjSelectedUrl As Object = ComboBoxUrlLists.SelectedItem
                 ComboBoxXlxName.Items.Remove(ComboBoxXlxName.SelectedItem)
                 Dim IntKeta1 As Integer = ComboBoxUrlLists.SelectedIndex
-                ' Removing the selected item from each list relies on the two lists having
-                ' matching SelectedIndex values.
-                ComboBoxUrlLists.Items.Remove(ComboBoxUrlLists.SelectedItem)
+                ComboBoxUrlLists.Items.Remove(ObjSelectedUrl)
 
                 If ComboBoxXlxName.Items.Count = 0 Then
                     ComboBoxXlxName.Text = ""
