@@ -16,18 +16,19 @@ Module FormDriver
     ReadOnly ProgramFolder As String = Path.GetDirectoryName(GetType(FormDriver).Assembly.Location)
 
     ''' <summary>
-    ''' Runs one test inside a process started from the program's folder, as the program is.
+    ''' Runs one test inside a process started from the program's folder, as the program is, and
+    ''' ends the process with the windows and timers the test left.
     ''' </summary>
-    Function Main(ByVal Args() As String) As Integer
+    Sub Main(ByVal Args() As String)
         Try
             Dim Test As Object = Activator.CreateInstance(Type.GetType(Args(0)))
             Test.GetType().GetMethod(Args(1)).Invoke(Test, Nothing)
-            Return 0
+            Environment.Exit(0)
         Catch ex As Reflection.TargetInvocationException
             Console.WriteLine(ex.InnerException.ToString())
-            Return 1
+            Environment.Exit(1)
         End Try
-    End Function
+    End Sub
 
     ''' <summary>
     ''' Application.StartupPath is the folder of the process's own exe, so the calling test runs
@@ -76,15 +77,15 @@ Module FormDriver
         Return Form
     End Function
 
-    Function IniPath(ByVal Name As String) As String
+    Function ProgramFile(ByVal Name As String) As String
         Return Path.Combine(ProgramFolder, Name)
     End Function
 
     Private Sub PutIniFile(ByVal Name As String, ByVal Text As String)
         If Text Is Nothing Then
-            File.Delete(IniPath(Name))
+            File.Delete(ProgramFile(Name))
         Else
-            File.WriteAllText(IniPath(Name), Text)
+            File.WriteAllText(ProgramFile(Name), Text)
         End If
     End Sub
 

@@ -20,8 +20,8 @@ Public Class StartTests
     Sub StartCreatesMissingFilesEmpty()
         If RunAsProgram(Me) Then Return
         Dim Form = StartFormMain()
-        Assert.Equal("", File.ReadAllText(IniPath("url.ini")))
-        Assert.Equal("", File.ReadAllText(IniPath("settings.ini")))
+        Assert.Equal("", File.ReadAllText(ProgramFile("url.ini")))
+        Assert.Equal("", File.ReadAllText(ProgramFile("settings.ini")))
         Assert.Equal(0, Form.ComboBoxXlxName.Items.Count)
     End Sub
 
