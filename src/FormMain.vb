@@ -802,14 +802,26 @@ Private Shared Function mciSendString(ByVal command As String, ByVal buffer As S
         ' InStr is 1-based, so a match at position 31 keeps the first 30 characters. Without
         ' "?show=repeaters" in the text, InStr returns 0 and Substring throws.
         Dim StrSeparateUrl As String = ComboBoxUrlLists.Text.Substring(0, StrIndexCode - 1)
-        Process.Start(StrSeparateUrl)
+        PvOpenUrlInBrowser(StrSeparateUrl)
     End Sub
 
     Private Sub ButtonShowReflectorlists_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ButtonShowReflectorlists.Click
         Dim StrIndexCode As Integer
         StrIndexCode = InStr(ComboBoxUrlLists.Text, "?show=repeaters")
         Dim StrSeparateUrl As String = ComboBoxUrlLists.Text.Substring(0, StrIndexCode - 1)
-        Process.Start(StrSeparateUrl + "?show=reflectors")
+        PvOpenUrlInBrowser(StrSeparateUrl + "?show=reflectors")
+    End Sub
+
+    ''' <summary>
+    ''' Opens the URL in the system's browser. Mono cannot start a URL itself on Linux, so there the
+    ''' URL is handed to xdg-open.
+    ''' </summary>
+    Private Sub PvOpenUrlInBrowser(ByVal StrUrl As String)
+        If Environment.OSVersion.Platform = PlatformID.Unix Then
+            Process.Start("xdg-open", """" + StrUrl + """")
+        Else
+            Process.Start(StrUrl)
+        End If
     End Sub
 
     Private Sub AboutAToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles AboutAToolStripMenuItem.Click
