@@ -12,6 +12,17 @@ Public Class WatchTests
         Return Form
     End Function
 
+    ''' <summary>
+    ''' Starts watching the two stations of the stand-in page, then logs in a third below them.
+    ''' </summary>
+    Private Shared Function StartWatchingThenLogin(ByVal CallSign As String, ByVal LinkedModule As String) As FormMain
+        Dim Server As New DashboardServer
+        Dim Form = StartWatching(Server)
+        Assert.True(WaitFor(Function() Form.DataGridViewLoginWatcher.Rows.Count = 2))
+        Server.AddStation(3, CallSign, LinkedModule)
+        Return Form
+    End Function
+
     Private Shared Function GridCalls(ByVal Form As FormMain) As String()
         Return Form.DataGridViewLoginWatcher.Rows.Cast(Of DataGridViewRow).Select(Function(Row) CStr(Row.Cells(1).Value)).ToArray()
     End Function
@@ -46,10 +57,7 @@ Public Class WatchTests
             Assert.Matches("(?s)Sound\\A\\Question.wav.*\\J.wav.*\\A.wav.*\\3.wav.*\\C.wav.*\\C.wav.*\\Module.wav.*\\C.wav.*\\Connected.wav"" alias Connected.*close Connected", Log)
             Return
         End If
-        Dim Server As New DashboardServer
-        Dim Form = StartWatching(Server)
-        Assert.True(WaitFor(Function() Form.DataGridViewLoginWatcher.Rows.Count = 2))
-        Server.AddStation(3, "JA3CC", "C")
+        Dim Form = StartWatchingThenLogin("JA3CC", "C")
         Assert.True(WaitFor(Function() Form.NotifyIconDisplayNewCallsign.BalloonTipTitle = "XLX999 New Login."))
         Assert.Equal("JA3CC Module:C" & vbCrLf, Form.NotifyIconDisplayNewCallsign.BalloonTipText)
         Assert.True(WaitFor(Function() Form.DataGridViewLoginWatcher.Rows(2).Cells(0).Value IsNot Nothing))
@@ -64,10 +72,7 @@ Public Class WatchTests
             Assert.Matches("(?s)\\1.wav.*\\Module.wav.*\\None.wav.*\\Connected.wav", Log)
             Return
         End If
-        Dim Server As New DashboardServer
-        Dim Form = StartWatching(Server)
-        Assert.True(WaitFor(Function() Form.DataGridViewLoginWatcher.Rows.Count = 2))
-        Server.AddStation(3, "BRAMEVIK1", "")
+        Dim Form = StartWatchingThenLogin("BRAMEVIK1", "")
         Assert.True(WaitFor(Function() Form.BackgroundImage IsNot Nothing))
         Assert.True(Form.TimerAuthorPicture.Enabled)
         Assert.True(WaitFor(Function() Not Form.TimerAuthorPicture.Enabled))
@@ -83,10 +88,7 @@ Public Class WatchTests
             Assert.DoesNotContain("Connected.wav", Log)
             Return
         End If
-        Dim Server As New DashboardServer
-        Dim Form = StartWatching(Server)
-        Assert.True(WaitFor(Function() Form.DataGridViewLoginWatcher.Rows.Count = 2))
-        Server.AddStation(3, "JA3CCCCCCC", "C")
+        Dim Form = StartWatchingThenLogin("JA3CCCCCCC", "C")
         Assert.True(WaitFor(Function() Form.ButtonCancelSound.Enabled))
         WaitFor(Function() False, 0.5)
         Form.ButtonCancelSound.PerformClick()
