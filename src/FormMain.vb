@@ -282,9 +282,9 @@ Private Shared Function mciSendString(ByVal command As String, ByVal buffer As S
         If ((aMsg.Msg = WM_SYSCOMMAND) AndAlso (aMsg.WParam.ToInt32 = SC_MINIMIZE)) Then
 
             Hide()
-            ' NotifyIcon text is limited to 63 characters, so the XLX name plus this suffix must
-            ' stay within that.
-            NotifyIconDisplayNewCallsign.Text = ComboBoxXlxName.Text + " Dashboard Watcher"
+            ' NotifyIcon text is limited to 63 characters, so the XLX name plus this suffix is cut
+            ' to that length.
+            NotifyIconDisplayNewCallsign.Text = Microsoft.VisualBasic.Left(ComboBoxXlxName.Text + " Dashboard Watcher", 63)
             NotifyIconDisplayNewCallsign.Visible = True
         Else
             MyBase.WndProc(aMsg)
@@ -392,7 +392,8 @@ Private Shared Function mciSendString(ByVal command As String, ByVal buffer As S
             Else
                 MsgBox("Please Copy From URL[Repeaters / Nodes(*)]", MsgBoxStyle.Exclamation, "Error")
                 ' Checking Stop unchecks Start and runs the Stop handler, which re-enables the
-                ' settings controls.
+                ' settings controls and puts back the minutes kept here.
+                PvIntCountHours = NumericUpDownLastMinutes.Value
                 RadioButtonLoginWatcherStop.Checked = True
                 ComboBoxUrlLists.Focus()
             End If
@@ -509,7 +510,7 @@ Private Shared Function mciSendString(ByVal command As String, ByVal buffer As S
         Catch
             TimerLoginWatcher.Enabled = False
             RadioButtonLoginWatcherStop.Checked = True
-            MsgBox("Dashboard Watcher HtmlTag Error.", MsgBoxStyle.Critical, MsgBoxStyle.OkOnly)
+            MsgBox("Dashboard Watcher HtmlTag Error.", MsgBoxStyle.Critical, "Error")
             Exit Sub
         End Try
 
@@ -800,7 +801,11 @@ Private Shared Function mciSendString(ByVal command As String, ByVal buffer As S
         Dim StrIndexCode As Integer
         StrIndexCode = InStr(ComboBoxUrlLists.Text, "?show=repeaters")
         ' InStr is 1-based, so a match at position 31 keeps the first 30 characters. Without
-        ' "?show=repeaters" in the text, InStr returns 0 and Substring throws.
+        ' "?show=repeaters" in the text, InStr returns 0 and nothing is opened.
+        If StrIndexCode = 0 Then
+            MsgBox("Please Copy From URL[Repeaters / Nodes(*)]", MsgBoxStyle.Exclamation, "Error")
+            Exit Sub
+        End If
         Dim StrSeparateUrl As String = ComboBoxUrlLists.Text.Substring(0, StrIndexCode - 1)
         PvOpenUrlInBrowser(StrSeparateUrl)
     End Sub
@@ -808,6 +813,10 @@ Private Shared Function mciSendString(ByVal command As String, ByVal buffer As S
     Private Sub ButtonShowReflectorlists_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ButtonShowReflectorlists.Click
         Dim StrIndexCode As Integer
         StrIndexCode = InStr(ComboBoxUrlLists.Text, "?show=repeaters")
+        If StrIndexCode = 0 Then
+            MsgBox("Please Copy From URL[Repeaters / Nodes(*)]", MsgBoxStyle.Exclamation, "Error")
+            Exit Sub
+        End If
         Dim StrSeparateUrl As String = ComboBoxUrlLists.Text.Substring(0, StrIndexCode - 1)
         PvOpenUrlInBrowser(StrSeparateUrl + "?show=reflectors")
     End Sub
@@ -1326,7 +1335,7 @@ Private Shared Function mciSendString(ByVal command As String, ByVal buffer As S
                 Next
 
 
-                ' A duplicate name ends the add. A duplicate URL only warns, and the name is still
+                ' A duplicate name ends the add. A duplicate URL only warns, and the pair is still
                 ' inserted.
                 If BlNameCheck = True Then
                     MsgBox("This is a Duplicate XLX Name.", MsgBoxStyle.Critical, "Error Name...")
@@ -1340,7 +1349,7 @@ Private Shared Function mciSendString(ByVal command As String, ByVal buffer As S
                     ComboBoxXlxName.Items.Insert(0, ComboBoxXlxName.Text)
                 End If
 
-                If BlUrlCheck = False Then
+                If BlNameCheck = False Then
                     ComboBoxUrlLists.Items.Insert(0, ComboBoxUrlLists.Text)
                 End If
             End If

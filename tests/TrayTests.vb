@@ -35,6 +35,9 @@ Public Class TrayTests
         Form.ButtonShowReflectorlists.PerformClick()
         Assert.True(WaitFor(Function() File.ReadAllLines(Opened).Length = 2))
         Assert.Equal({"http://127.0.0.1:8080/index.php", "http://127.0.0.1:8080/index.php?show=reflectors"}, File.ReadAllLines(Opened))
+        Form.ComboBoxUrlLists.Text = "http://127.0.0.1:8080/index.php"
+        Assert.Equal({"Please Copy From URL[Repeaters / Nodes(*)]"}, AnswerMsgBox(Sub() Form.ButtonShowDashboard.PerformClick()))
+        Assert.Equal({"Please Copy From URL[Repeaters / Nodes(*)]"}, AnswerMsgBox(Sub() Form.ButtonShowReflectorlists.PerformClick()))
     End Sub
 
     <Fact>

@@ -33,7 +33,8 @@ Public Class UrlListTests
         Form.ComboBoxXlxName.Text = "XLX003"
         Form.ComboBoxUrlLists.Text = URL_A
         Assert.Equal({"This is a Duplicate URL."}, AnswerMsgBox(Sub() Form.ButtonAddUrlLists.PerformClick()))
-        Assert.Equal("XLX003", Form.ComboBoxXlxName.Items(0))
+        Assert.Equal({"XLX003", "XLX002", "XLX001"}, Form.ComboBoxXlxName.Items.Cast(Of String))
+        Assert.Equal({URL_A, URL_B, URL_A}, Form.ComboBoxUrlLists.Items.Cast(Of String))
     End Sub
 
     <Fact>
