@@ -801,7 +801,7 @@ Private Shared Function mciSendString(ByVal command As String, ByVal buffer As S
         Dim StrIndexCode As Integer
         StrIndexCode = InStr(ComboBoxUrlLists.Text, "?show=repeaters")
         ' InStr is 1-based, so a match at position 31 keeps the first 30 characters. Without
-        ' "?show=repeaters" in the text, InStr returns 0 and nothing is opened.
+        ' "?show=repeaters" in the text, InStr returns 0 and Start's message is shown instead.
         If StrIndexCode = 0 Then
             MsgBox("Please Copy From URL[Repeaters / Nodes(*)]", MsgBoxStyle.Exclamation, "Error")
             Exit Sub

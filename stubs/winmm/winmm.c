@@ -6,7 +6,6 @@
  * length has passed since play, then "stopped", and writes every command to standard error.
  */
 #include <stdio.h>
-#include <stdlib.h>
 #include <string.h>
 #include <strings.h>
 #include <time.h>
@@ -21,7 +20,6 @@ typedef struct {
     char name[64];
     double length;      /* seconds of sound in the wav file */
     double started;     /* monotonic time of play, or -1 when not playing */
-    int volume;
 } Alias;
 
 static Alias aliases[MAX_ALIASES];
@@ -140,7 +138,6 @@ int mciSendString(const char *command, char *buffer, int buffer_size, void *call
         snprintf(alias->name, sizeof alias->name, "%s", name);
         alias->length = wav_length(f);
         alias->started = -1;
-        alias->volume = 1000;
         fclose(f);
         return 0;
     }
@@ -156,10 +153,7 @@ int mciSendString(const char *command, char *buffer, int buffer_size, void *call
     } else if (!strcasecmp(verb, "close")) {
         *alias = aliases[--alias_count];
     } else if (!strcasecmp(verb, "setaudio")) {
-        char *word;
-        while ((word = next_word(&rest)))
-            if (!strcasecmp(word, "to") && (word = next_word(&rest)))
-                alias->volume = atoi(word);
+        /* Nothing is heard, so the volume only shows in the logged command. */
     } else if (!strcasecmp(verb, "status")) {
         char *item = next_word(&rest);
         if (!item || strcasecmp(item, "mode"))
