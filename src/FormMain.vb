@@ -144,11 +144,9 @@ Private Shared Function mciSendString(ByVal command As String, ByVal buffer As S
     'Save URL in '.Ini' file Name is OptionPath ver 0.1.5
     Public Sub PlSaveUrlText()
         Dim ItmCount As Integer
-        Dim StrReadAll() As String
         Dim StrCombine() As String
 
         ItmCount = ComboBoxUrlLists.Items.Count
-        Dim StrSaveUrl(ItmCount) As String
 
         ' An empty list leaves url.ini as an empty file rather than removing it.
         If ItmCount = 0 Then
@@ -178,10 +176,8 @@ Private Shared Function mciSendString(ByVal command As String, ByVal buffer As S
             End Try
 
             For k As Integer = 1 To ItmCount
-                ReDim Preserve StrReadAll(k)
-                StrReadAll(k) = StrCombine(k)
                 Try
-                    My.Computer.FileSystem.WriteAllText(System.Windows.Forms.Application.StartupPath + StrSaveUrlOptionPath, StrReadAll(k) + vbCrLf, True)
+                    My.Computer.FileSystem.WriteAllText(System.Windows.Forms.Application.StartupPath + StrSaveUrlOptionPath, StrCombine(k) + vbCrLf, True)
                 Catch ex As Exception
                     MsgBox(ex.Message)
                 End Try
@@ -193,10 +189,7 @@ Private Shared Function mciSendString(ByVal command As String, ByVal buffer As S
 
     'Load URL at '.Ini' file.
     Public Sub PlLoadUrlText()
-        Dim IntCountUrl As Integer
         Dim StrReadAll() As String
-        Dim IntLine As Integer
-        Dim StrLoadUrl() As String
         Dim IntKeta As Integer
         Dim StrLoadName As String
         Dim StrLoadCode As String
@@ -207,26 +200,18 @@ Private Shared Function mciSendString(ByVal command As String, ByVal buffer As S
             Exit Sub
         End Try
 
-        IntLine = StrReadAll.Count
-
-        ReDim StrLoadUrl(IntLine)
-
-        IntCountUrl = 1
-
         For Each StrReadLine As String In StrReadAll
-            StrLoadUrl(IntCountUrl) = StrReadLine
-            If StrLoadUrl(IntCountUrl) <> "" Then
+            If StrReadLine <> "" Then
                 ' Splits at the first comma, so a name may not contain a comma but a URL may. A
                 ' non-empty line with no comma gives Mid a length of -1, which throws.
-                IntKeta = InStr(StrLoadUrl(IntCountUrl), ",")
-                StrLoadName = Mid(StrLoadUrl(IntCountUrl), 1, IntKeta - 1)
-                StrLoadCode = Mid(StrLoadUrl(IntCountUrl), IntKeta + 1)
+                IntKeta = InStr(StrReadLine, ",")
+                StrLoadName = Mid(StrReadLine, 1, IntKeta - 1)
+                StrLoadCode = Mid(StrReadLine, IntKeta + 1)
                 ' Inserting at index 0 reverses the file order on load. Saving writes index 0
                 ' first, so lines A, B, C load as C, B, A and are saved in that order.
                 ComboBoxXlxName.Items.Insert(0, StrLoadName)
                 ComboBoxUrlLists.Items.Insert(0, StrLoadCode)
             End If
-            IntCountUrl += 1
         Next
 
     End Sub
@@ -593,8 +578,6 @@ Private Shared Function mciSendString(ByVal command As String, ByVal buffer As S
                     End If
                     NotifyIconDisplayNewCallsign.ShowBalloonTip(1000)
 
-                    Dim IntKeta1 As Integer = Len(ArrStrDvStationCall(k))
-                    Dim StrSplice(IntKeta1 - 1) As String
                     Dim IntStartKeta As Integer
                     Dim IntStoppKeta As Integer
 
@@ -693,8 +676,6 @@ Private Shared Function mciSendString(ByVal command As String, ByVal buffer As S
                     End If
                     NotifyIconDisplayNewCallsign.ShowBalloonTip(1000)
 
-                    Dim IntKeta1 As Integer = Len(ArrStrDvStationCall(k))
-                    Dim StrSplice(IntKeta1 - 1) As String
                     Dim IntStartKeta As Integer
                     Dim IntStoppKeta As Integer
 
@@ -742,14 +723,13 @@ Private Shared Function mciSendString(ByVal command As String, ByVal buffer As S
     Private Sub TimerBlink_Tick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles TimerBlink.Tick
         Static BlTimerBlink As Boolean
         Static IntBlinkTime As Integer
-        Dim Kk As Boolean = True
 
         'countUp login new complete.
         Dim NewlyaddBLinkVal As Integer = PvBlBLinkDvStation.Count 'PvBlBLinkDvStation.Countの数を代入
         For i As Integer = 1 To NewlyaddBLinkVal
             Select Case BlTimerBlink
                 Case False
-                Case Kk
+                Case True
                     If IntBlinkTime < 9 Then
                         IntBlinkTime += 1
                         TimerBlink.Interval = 2000
@@ -782,15 +762,14 @@ Private Shared Function mciSendString(ByVal command As String, ByVal buffer As S
     End Sub
 
     Private Sub ButtonSndChkStop_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ButtonSndChkStop.Click
-        Dim SoundAliasName As String = SOUND_WELCOME
         Dim Command As String
         'sound stoped at.
-        Command = "stop " + SoundAliasName
+        Command = "stop " + SOUND_WELCOME
 
         mciSendString(Command, Nothing, 0, IntPtr.Zero)
 
         'sound closed at.
-        Command = "close " + SoundAliasName
+        Command = "close " + SOUND_WELCOME
 
         mciSendString(Command, Nothing, 0, IntPtr.Zero)
         ButtonSndChkStop.Enabled = False
@@ -852,8 +831,6 @@ Private Shared Function mciSendString(ByVal command As String, ByVal buffer As S
 
         '開始と停止を行う関数
         Dim Command As String
-        Dim BlnMci As Boolean
-        Dim DsRetString As New String(ControlChars.NullChar, 255)
 
         ButtonCancelSound.Enabled = True
 
@@ -861,7 +838,6 @@ Private Shared Function mciSendString(ByVal command As String, ByVal buffer As S
 
         'File path read for sound.
         For i As Integer = 0 To FileIndexCount - 1
-            BlnMci = False
             StrSoundFunction(i) = PvStrSoundPlay.Substring(i, 1)
             ReDim Preserve StrFilePath(i)
             ReDim Preserve aliasName(i)
@@ -870,7 +846,6 @@ Private Shared Function mciSendString(ByVal command As String, ByVal buffer As S
                 Case "?"
                     StrFilePath(i) = System.Windows.Forms.Application.StartupPath + "\Sound\" + "Question.wav"
                     aliasName(i) = "Question"
-                    BlnMci = False
                 Case "-"
                     StrFilePath(i) = System.Windows.Forms.Application.StartupPath + "\Sound\" + "Space.wav"
                     aliasName(i) = "Space"
@@ -889,7 +864,6 @@ Private Shared Function mciSendString(ByVal command As String, ByVal buffer As S
             End Select
         Next 'End.
 
-        Dim Testbuf As New System.Text.StringBuilder
 #End Region
 
 #Region "SoundInclude"
@@ -1129,8 +1103,6 @@ Private Shared Function mciSendString(ByVal command As String, ByVal buffer As S
         Dim StrSoundFunction(FileIndexCount - 1) As String
 
         '開始と停止を行う関数
-        Dim BlnMci As Boolean
-        Dim DsRetString As New String(ControlChars.NullChar, 255)
 
         ButtonCancelSound.Enabled = True
 
@@ -1138,7 +1110,6 @@ Private Shared Function mciSendString(ByVal command As String, ByVal buffer As S
 
         'File path read for sound.
         For i As Integer = 0 To FileIndexCount - 1
-            BlnMci = False
             StrSoundFunction(i) = PvStrSoundPlay.Substring(i, 1)
             ReDim Preserve PvStrFilePath(i)
             ReDim Preserve PvStrAliasName(i)
@@ -1148,7 +1119,6 @@ Private Shared Function mciSendString(ByVal command As String, ByVal buffer As S
                     Case "?"
                         PvStrFilePath(i) = System.Windows.Forms.Application.StartupPath + "\Sound\A\" + "Question.wav"
                         PvStrAliasName(i) = "Question"
-                        BlnMci = False
                     Case "-"
                         PvStrFilePath(i) = System.Windows.Forms.Application.StartupPath + "\Sound\A\" + "Space.wav"
                         PvStrAliasName(i) = "Space"
@@ -1185,7 +1155,6 @@ Private Shared Function mciSendString(ByVal command As String, ByVal buffer As S
                     Case "?"
                         PvStrFilePath(i) = System.Windows.Forms.Application.StartupPath + "\Sound\B\" + "Question.wav"
                         PvStrAliasName(i) = "Question"
-                        BlnMci = False
                     Case "-"
                         PvStrFilePath(i) = System.Windows.Forms.Application.StartupPath + "\Sound\B\" + "Space.wav"
                         PvStrAliasName(i) = "Space"
@@ -1224,7 +1193,6 @@ Private Shared Function mciSendString(ByVal command As String, ByVal buffer As S
     End Sub
 
     Private Sub TimerPlaySound_Tick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles TimerPlaySound.Tick
-        Dim ResultBuf As System.Text.StringBuilder = New StringBuilder
         Dim PvIntCountPlayNumber As Integer
         ' An empty current path and alias means a new sequence, so index 0 is played. Otherwise
         ' TimerSoundStatus has already placed the next file in PvStrPlayFilePath and
@@ -1363,12 +1331,10 @@ Private Shared Function mciSendString(ByVal command As String, ByVal buffer As S
             Dim MsgBox1 As MsgBoxResult
             MsgBox1 = MsgBox("Is This URL Delete OK?", MsgBoxStyle.Exclamation + MsgBoxStyle.YesNo, "Delete URL?")
             If MsgBox1 = MsgBoxResult.Yes Then
-                Dim IntKeta As Integer = ComboBoxXlxName.SelectedIndex
                 ' The URL is taken before the name is removed, because removing the selected name
                 ' may move the selection of both lists.
                 Dim ObjSelectedUrl As Object = ComboBoxUrlLists.SelectedItem
                 ComboBoxXlxName.Items.Remove(ComboBoxXlxName.SelectedItem)
-                Dim IntKeta1 As Integer = ComboBoxUrlLists.SelectedIndex
                 ComboBoxUrlLists.Items.Remove(ObjSelectedUrl)
 
                 If ComboBoxXlxName.Items.Count = 0 Then
@@ -1422,9 +1388,8 @@ Private Shared Function mciSendString(ByVal command As String, ByVal buffer As S
     ''' PvDblVolume when they are next opened.
     ''' </summary>
     Private Sub TrackBarPlaySound_ValueChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles TrackBarPlaySound.ValueChanged
-        Dim SoundAliasName As String = SOUND_WELCOME
         PvDblVolume = TrackBarPlaySound.Value
-        mciSendString("setaudio " & SoundAliasName & " volume to " & PvDblVolume, Nothing, 0, 0)
+        mciSendString("setaudio " & SOUND_WELCOME & " volume to " & PvDblVolume, Nothing, 0, 0)
     End Sub
 
     Private Sub TimerCheckSound_Tick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles TimerCheckSound.Tick
@@ -1439,32 +1404,30 @@ Private Shared Function mciSendString(ByVal command As String, ByVal buffer As S
             FilePath = System.Windows.Forms.Application.StartupPath + "\Sound\B\" + "Welcome.wav"
         End If
 
-        Dim SoundAliasName As String = SOUND_WELCOME
-
         If ButtonSndChkPlay.Enabled = False Then
-            mciSendString("status " & SoundAliasName & " mode", ResultBuf, ResultBuf.Capacity, 0)
+            mciSendString("status " & SOUND_WELCOME & " mode", ResultBuf, ResultBuf.Capacity, 0)
             StrReplace = Replace(ResultBuf.ToString, vbNullChar, "")
             If StrReplace = "playing" Then
             ElseIf StrReplace = Nothing Then
                 Dim Command As String
                 'sound play begin.
-                Command = "open """ & FilePath & """ alias " & SoundAliasName & " type mpegvideo"
+                Command = "open """ & FilePath & """ alias " & SOUND_WELCOME & " type mpegvideo"
 
                 If mciSendString(Command, Nothing, 0, 0) = 0 Then
 
                 Else
                     Return
                 End If
-                Command = "setaudio """ & SoundAliasName & """ volume to " & PvDblVolume
+                Command = "setaudio """ & SOUND_WELCOME & """ volume to " & PvDblVolume
                 mciSendString(Command, Nothing, 0, 0)
 
                 'play.
-                Command = "play " & SoundAliasName
+                Command = "play " & SOUND_WELCOME
                 mciSendString(Command, Nothing, 0, 0)
             ElseIf StrReplace = "stopped" Then
                 Dim Command As String
                 'sound closed at.
-                Command = "close " + SoundAliasName
+                Command = "close " + SOUND_WELCOME
 
                 mciSendString(Command, Nothing, 0, IntPtr.Zero)
                 ButtonSndChkPlay.Enabled = True
