@@ -40,7 +40,7 @@ Private Shared Function mciSendString(ByVal command As String, ByVal buffer As S
     ''' </summary>
     Const SP_ACTION_CALLSIGN As String = "BRAMEVIK"
     Const SOUND_WELCOME As String = "WelcomeSound"
-    Const BALLONTIP_NEW_CALL As String = " New Login."
+    Const BALLOONTIP_NEW_CALL As String = " New Login."
     Const OPTIONS_MAX As Integer = 5
     ''' <summary>
     ''' These numbers are also line positions in settings.ini. Loading reads by position, not by the
@@ -192,7 +192,7 @@ Private Shared Function mciSendString(ByVal command As String, ByVal buffer As S
         Dim StrReadAll() As String
         Dim IntKeta As Integer
         Dim StrLoadName As String
-        Dim StrLoadCode As String
+        Dim StrLoadUrl As String
         Try
             StrReadAll = System.IO.File.ReadAllLines(System.Windows.Forms.Application.StartupPath + StrSaveUrlOptionPath)
         Catch obj As System.IO.FileNotFoundException
@@ -206,11 +206,11 @@ Private Shared Function mciSendString(ByVal command As String, ByVal buffer As S
                 ' non-empty line with no comma gives Mid a length of -1, which throws.
                 IntKeta = InStr(StrReadLine, ",")
                 StrLoadName = Mid(StrReadLine, 1, IntKeta - 1)
-                StrLoadCode = Mid(StrReadLine, IntKeta + 1)
+                StrLoadUrl = Mid(StrReadLine, IntKeta + 1)
                 ' Inserting at index 0 reverses the file order on load. Saving writes index 0
                 ' first, so lines A, B, C load as C, B, A and are saved in that order.
                 ComboBoxXlxName.Items.Insert(0, StrLoadName)
-                ComboBoxUrlLists.Items.Insert(0, StrLoadCode)
+                ComboBoxUrlLists.Items.Insert(0, StrLoadUrl)
             End If
         Next
 
@@ -336,7 +336,7 @@ Private Shared Function mciSendString(ByVal command As String, ByVal buffer As S
     Private PvStrFilePath() As String
     Private PvStrAliasName() As String
     Private PvStrPlayFilePath As String
-    Private PvBlSpacialActionCall() As Boolean
+    Private PvBlSpecialActionCall() As Boolean
     ''' <summary>
     ''' 1-based flags of grid rows that get the new-login image. Index 0 is unused.
     ''' </summary>
@@ -344,7 +344,7 @@ Private Shared Function mciSendString(ByVal command As String, ByVal buffer As S
     Private BlNewLoginStation() As Boolean
 
     Private PvDblVolume As Double
-    Private PvIntCountHours As Integer
+    Private PvIntCountMinutes As Integer
 
     Private Sub RadioButtonLoginWatcherStart_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles RadioButtonLoginWatcherStart.CheckedChanged
         If RadioButtonLoginWatcherStart.Checked = True Then
@@ -373,12 +373,12 @@ Private Shared Function mciSendString(ByVal command As String, ByVal buffer As S
 
                 ' Keeps the starting minutes so Stop can restore them after TimerCountPastStart
                 ' has counted them down.
-                PvIntCountHours = NumericUpDownLastMinutes.Value
+                PvIntCountMinutes = NumericUpDownLastMinutes.Value
             Else
                 MsgBox("Please Copy From URL[Repeaters / Nodes(*)]", MsgBoxStyle.Exclamation, "Error")
                 ' Checking Stop unchecks Start and runs the Stop handler, which re-enables the
                 ' settings controls and puts back the minutes kept here.
-                PvIntCountHours = NumericUpDownLastMinutes.Value
+                PvIntCountMinutes = NumericUpDownLastMinutes.Value
                 RadioButtonLoginWatcherStop.Checked = True
                 ComboBoxUrlLists.Focus()
             End If
@@ -399,7 +399,7 @@ Private Shared Function mciSendString(ByVal command As String, ByVal buffer As S
             RadioButtonSelectSoundB.Enabled = True
             ' Puts back the minutes value from Start. For example, 3 counts down to 0 and is shown
             ' as 3 again.
-            NumericUpDownLastMinutes.Value = PvIntCountHours
+            NumericUpDownLastMinutes.Value = PvIntCountMinutes
             TimerCountPastStart.Enabled = False
             ' WebBrowserLoginWatcher_Navigating cancels this navigation, because Stop is already
             ' checked at this point.
@@ -414,12 +414,12 @@ Private Shared Function mciSendString(ByVal command As String, ByVal buffer As S
         Dim TdElementCollection As Windows.Forms.HtmlElementCollection = WebBrowserLoginWatcher.Document.GetElementsByTagName("TD")
         Dim IntDvStationCount As Integer
         Dim ArrStrDvStationCall() As String
-        Dim ArrStrDvStationName() As String
+        Dim ArrStrDvStationLinkedFor() As String
         Dim ArrStrDvStationLinked() As String
         Dim ArrStrDvStationModule() As String
         Static PvIntLoopCount As Integer
         Static ArrStrLastDvStationCall() As String
-        Static ArrStrLastDvStationName() As String
+        Static ArrStrLastDvStationLinkedFor() As String
         Static ArrStrLastDvStationLinked() As String
         Static ArrStrLastDvStationModule() As String
         Dim BlNewLogin As Boolean
@@ -432,8 +432,8 @@ Private Shared Function mciSendString(ByVal command As String, ByVal buffer As S
             For NumPvLoopCount = 0 To TableElementCollection.Count - 1
                 If InStr(TableElementCollection(NumPvLoopCount).OuterHtml, "TABLE") > 0 Then
                     Try
-                        Dim CallRelayArray As Object = TableElementCollection(NumPvLoopCount).OuterHtml
-                        If CallRelayArray Like "*DV Station*" Then
+                        Dim StrOuterHtml As String = TableElementCollection(NumPvLoopCount).OuterHtml
+                        If StrOuterHtml Like "*DV Station*" Then
                             BlPvHttpStsCheck = True
                         End If
                     Catch
@@ -455,36 +455,36 @@ Private Shared Function mciSendString(ByVal command As String, ByVal buffer As S
             For NumPvLoopRelay As Integer = 0 To TdElementCollection.Count - 1
                 If InStr(TdElementCollection(NumPvLoopRelay).OuterHtml, "TD") > 0 Then     'Get X row?
                     Try
-                        Dim CallRelayArray As Object = TdElementCollection(NumPvLoopRelay).OuterHtml
+                        Dim StrOuterHtml As String = TdElementCollection(NumPvLoopRelay).OuterHtml
 
                         ' Station rows are found by their row-number cell. The first row is the
                         ' cell whose OuterHtml ends in exactly "<TD align=center>1</TD>", so the
                         ' tag case, attribute spelling and lack of quotes must match what the
                         ' browser returns.
-                        If CallRelayArray Like "*<TD align=center>1</TD>" Then
+                        If StrOuterHtml Like "*<TD align=center>1</TD>" Then
                             IntDvStationCount += 1
                             ReDim Preserve ArrStrDvStationCall(IntDvStationCount)
-                            ReDim Preserve ArrStrDvStationName(IntDvStationCount)
+                            ReDim Preserve ArrStrDvStationLinkedFor(IntDvStationCount)
                             ReDim Preserve ArrStrDvStationLinked(IntDvStationCount)
                             ReDim Preserve ArrStrDvStationModule(IntDvStationCount)
                             ' Fields are read at fixed offsets from the number cell: call at +2,
-                            ' name at +5, linked at +7, module at +8. A change in the dashboard's
-                            ' column order shifts every field. If an offset runs past the
+                            ' linked for at +5, linked at +7, module at +8. A change in the
+                            ' dashboard's column order shifts every field. If an offset runs past the
                             ' collection, the swallowed exception leaves that station counted but
                             ' with its later fields Nothing.
                             ArrStrDvStationCall(IntDvStationCount) = TdElementCollection(NumPvLoopRelay + 2).InnerText     'MasterNumber
-                            ArrStrDvStationName(IntDvStationCount) = TdElementCollection(NumPvLoopRelay + 5).InnerText    'Linked for
+                            ArrStrDvStationLinkedFor(IntDvStationCount) = TdElementCollection(NumPvLoopRelay + 5).InnerText    'Linked for
                             ArrStrDvStationLinked(IntDvStationCount) = TdElementCollection(NumPvLoopRelay + 7).InnerText   'Linked Module
                             ArrStrDvStationModule(IntDvStationCount) = TdElementCollection(NumPvLoopRelay + 8).InnerText   'None item
 
-                        ElseIf CallRelayArray Like "*<TD align=center>" & IntDvStationCount + 1 & "</TD>" Then
+                        ElseIf StrOuterHtml Like "*<TD align=center>" & IntDvStationCount + 1 & "</TD>" Then
                             IntDvStationCount += 1
                             ReDim Preserve ArrStrDvStationCall(IntDvStationCount)
-                            ReDim Preserve ArrStrDvStationName(IntDvStationCount)
+                            ReDim Preserve ArrStrDvStationLinkedFor(IntDvStationCount)
                             ReDim Preserve ArrStrDvStationLinked(IntDvStationCount)
                             ReDim Preserve ArrStrDvStationModule(IntDvStationCount)
                             ArrStrDvStationCall(IntDvStationCount) = TdElementCollection(NumPvLoopRelay + 2).InnerText     'MasterNumber
-                            ArrStrDvStationName(IntDvStationCount) = TdElementCollection(NumPvLoopRelay + 5).InnerText    'Linked for
+                            ArrStrDvStationLinkedFor(IntDvStationCount) = TdElementCollection(NumPvLoopRelay + 5).InnerText    'Linked for
                             ArrStrDvStationLinked(IntDvStationCount) = TdElementCollection(NumPvLoopRelay + 7).InnerText   'Linked Module
                             ArrStrDvStationModule(IntDvStationCount) = TdElementCollection(NumPvLoopRelay + 8).InnerText   'None item
                         End If
@@ -509,13 +509,13 @@ Private Shared Function mciSendString(ByVal command As String, ByVal buffer As S
             For i As Integer = 1 To IntDvStationCount   'numPvNoloop
                 DataGridViewLoginWatcher.Rows.Add()
                 DataGridViewLoginWatcher.Rows(i - 1).Cells(1).Value = ArrStrDvStationCall(i)
-                DataGridViewLoginWatcher.Rows(i - 1).Cells(2).Value = ArrStrDvStationName(i)
+                DataGridViewLoginWatcher.Rows(i - 1).Cells(2).Value = ArrStrDvStationLinkedFor(i)
                 DataGridViewLoginWatcher.Rows(i - 1).Cells(3).Value = ArrStrDvStationLinked(i)
                 PvIntCountDvStation += 1
                 ReDim Preserve ArrStrLastDvStationCall(i)
                 ArrStrLastDvStationCall(i) = ArrStrDvStationCall(i)
-                ReDim Preserve ArrStrLastDvStationName(i)
-                ArrStrLastDvStationName(i) = ArrStrDvStationName(i)
+                ReDim Preserve ArrStrLastDvStationLinkedFor(i)
+                ArrStrLastDvStationLinkedFor(i) = ArrStrDvStationLinkedFor(i)
                 ReDim Preserve ArrStrLastDvStationLinked(i)
                 ArrStrLastDvStationLinked(i) = ArrStrDvStationLinked(i)
                 ReDim Preserve ArrStrLastDvStationModule(i)
@@ -530,7 +530,7 @@ Private Shared Function mciSendString(ByVal command As String, ByVal buffer As S
             DataGridViewLoginWatcher.Rows.Clear()
             PvIntCountDvStation = 0
             ReDim Preserve ArrStrLastDvStationCall(0)
-            ReDim Preserve ArrStrLastDvStationName(0)
+            ReDim Preserve ArrStrLastDvStationLinkedFor(0)
             ReDim Preserve ArrStrLastDvStationLinked(0)
             ReDim Preserve ArrStrLastDvStationModule(0)
             PvIntLoopCount = 0
@@ -548,13 +548,13 @@ Private Shared Function mciSendString(ByVal command As String, ByVal buffer As S
             For i As Integer = 1 To IntDvStationCount   'numPvNoloop
                 DataGridViewLoginWatcher.Rows.Add()
                 DataGridViewLoginWatcher.Rows(i - 1).Cells(1).Value = ArrStrDvStationCall(i)
-                DataGridViewLoginWatcher.Rows(i - 1).Cells(2).Value = ArrStrDvStationName(i)
+                DataGridViewLoginWatcher.Rows(i - 1).Cells(2).Value = ArrStrDvStationLinkedFor(i)
                 DataGridViewLoginWatcher.Rows(i - 1).Cells(3).Value = ArrStrDvStationLinked(i)
                 PvIntCountDvStation += 1
                 ReDim Preserve ArrStrLastDvStationCall(i)
                 ArrStrLastDvStationCall(i) = ArrStrDvStationCall(i)
-                ReDim Preserve ArrStrLastDvStationName(i)
-                ArrStrLastDvStationName(i) = ArrStrDvStationName(i)
+                ReDim Preserve ArrStrLastDvStationLinkedFor(i)
+                ArrStrLastDvStationLinkedFor(i) = ArrStrDvStationLinkedFor(i)
                 ReDim Preserve ArrStrLastDvStationLinked(i)
                 ArrStrLastDvStationLinked(i) = ArrStrDvStationLinked(i)
                 ReDim Preserve ArrStrLastDvStationModule(i)
@@ -568,7 +568,7 @@ Private Shared Function mciSendString(ByVal command As String, ByVal buffer As S
                 If BlNewLoginStation(k) = True Then
                     PvIntCountDvStation = k 'get a new callsign number.
                     BlNewLoginStation(k) = False
-                    NotifyIconDisplayNewCallsign.BalloonTipTitle = ComboBoxXlxName.Text + BALLONTIP_NEW_CALL
+                    NotifyIconDisplayNewCallsign.BalloonTipTitle = ComboBoxXlxName.Text + BALLOONTIP_NEW_CALL
                     ' For strings, = Nothing is also true for "", so an empty Linked cell is shown
                     ' as "-".
                     If ArrStrDvStationLinked(k) = Nothing Then
@@ -579,13 +579,13 @@ Private Shared Function mciSendString(ByVal command As String, ByVal buffer As S
                     NotifyIconDisplayNewCallsign.ShowBalloonTip(1000)
 
                     Dim IntStartKeta As Integer
-                    Dim IntStoppKeta As Integer
+                    Dim IntStopKeta As Integer
 
-                    ' PvBlSpacialActionCall is indexed by character position in PvStrSoundPlay. It
+                    ' PvBlSpecialActionCall is indexed by character position in PvStrSoundPlay. It
                     ' is grown to the current length before anything is appended, so each appended
                     ' character has a slot.
                     IntStartKeta = Len(PvStrSoundPlay)
-                    ReDim Preserve PvBlSpacialActionCall(IntStartKeta)
+                    ReDim Preserve PvBlSpecialActionCall(IntStartKeta)
 
                     ' Calls starting with this prefix flag every position from the old length to
                     ' the new length. From an empty string, "?" + a 9-character call + "/A" makes
@@ -599,15 +599,15 @@ Private Shared Function mciSendString(ByVal command As String, ByVal buffer As S
                         ElseIf ArrStrDvStationLinked(k) <> Nothing Then
                             PvStrSoundPlay = PvStrSoundPlay + "?" + ArrStrDvStationCall(k) + "/" + ArrStrDvStationLinked(k)
                         End If
-                        IntStoppKeta = Len(PvStrSoundPlay)
-                        ReDim Preserve PvBlSpacialActionCall(IntStoppKeta)
+                        IntStopKeta = Len(PvStrSoundPlay)
+                        ReDim Preserve PvBlSpecialActionCall(IntStopKeta)
 
-                        For i As Integer = IntStartKeta To IntStoppKeta
-                            PvBlSpacialActionCall(i) = True
+                        For i As Integer = IntStartKeta To IntStopKeta
+                            PvBlSpecialActionCall(i) = True
                         Next
                     Else
-                        IntStoppKeta = Len(PvStrSoundPlay)
-                        ReDim Preserve PvBlSpacialActionCall(IntStoppKeta)
+                        IntStopKeta = Len(PvStrSoundPlay)
+                        ReDim Preserve PvBlSpecialActionCall(IntStopKeta)
                         PvStrSoundPlay = PvStrSoundPlay + "?" + ArrStrDvStationCall(k) + "/" + ArrStrDvStationLinked(k)
                     End If
                     ' All new stations found in one poll share one sound string. TimerSepWord
@@ -651,13 +651,13 @@ Private Shared Function mciSendString(ByVal command As String, ByVal buffer As S
             For i As Integer = 1 To IntDvStationCount   'numPvNoloop
                 DataGridViewLoginWatcher.Rows.Add()
                 DataGridViewLoginWatcher.Rows(i - 1).Cells(1).Value = ArrStrDvStationCall(i)
-                DataGridViewLoginWatcher.Rows(i - 1).Cells(2).Value = ArrStrDvStationName(i)
+                DataGridViewLoginWatcher.Rows(i - 1).Cells(2).Value = ArrStrDvStationLinkedFor(i)
                 DataGridViewLoginWatcher.Rows(i - 1).Cells(3).Value = ArrStrDvStationLinked(i)
                 PvIntCountDvStation += 1
                 ReDim Preserve ArrStrLastDvStationCall(i)
                 ArrStrLastDvStationCall(i) = ArrStrDvStationCall(i)
-                ReDim Preserve ArrStrLastDvStationName(i)
-                ArrStrLastDvStationName(i) = ArrStrDvStationName(i)
+                ReDim Preserve ArrStrLastDvStationLinkedFor(i)
+                ArrStrLastDvStationLinkedFor(i) = ArrStrDvStationLinkedFor(i)
                 ReDim Preserve ArrStrLastDvStationLinked(i)
                 ArrStrLastDvStationLinked(i) = ArrStrDvStationLinked(i)
                 ReDim Preserve ArrStrLastDvStationModule(i)
@@ -668,7 +668,7 @@ Private Shared Function mciSendString(ByVal command As String, ByVal buffer As S
                 If BlNewLoginStation(k) = True Then
                     PvIntCountDvStation = k 'get a new callsign number.
                     BlNewLoginStation(k) = False
-                    NotifyIconDisplayNewCallsign.BalloonTipTitle = ComboBoxXlxName.Text + BALLONTIP_NEW_CALL
+                    NotifyIconDisplayNewCallsign.BalloonTipTitle = ComboBoxXlxName.Text + BALLOONTIP_NEW_CALL
                     If ArrStrDvStationLinked(k) = Nothing Then
                         NotifyIconDisplayNewCallsign.BalloonTipText = ArrStrDvStationCall(k) + " Module: - " + vbCrLf
                     ElseIf ArrStrDvStationLinked(k) <> Nothing Then
@@ -677,10 +677,10 @@ Private Shared Function mciSendString(ByVal command As String, ByVal buffer As S
                     NotifyIconDisplayNewCallsign.ShowBalloonTip(1000)
 
                     Dim IntStartKeta As Integer
-                    Dim IntStoppKeta As Integer
+                    Dim IntStopKeta As Integer
 
                     IntStartKeta = Len(PvStrSoundPlay)
-                    ReDim Preserve PvBlSpacialActionCall(IntStartKeta)
+                    ReDim Preserve PvBlSpecialActionCall(IntStartKeta)
 
                     If ArrStrDvStationCall(k) Like "BRAMEVIK*" Then
                         If ArrStrDvStationLinked(k) = Nothing Then
@@ -688,15 +688,15 @@ Private Shared Function mciSendString(ByVal command As String, ByVal buffer As S
                         ElseIf ArrStrDvStationLinked(k) <> Nothing Then
                             PvStrSoundPlay = PvStrSoundPlay + "?" + ArrStrDvStationCall(k) + "/" + ArrStrDvStationLinked(k)
                         End If
-                        IntStoppKeta = Len(PvStrSoundPlay)
-                        ReDim Preserve PvBlSpacialActionCall(IntStoppKeta)
+                        IntStopKeta = Len(PvStrSoundPlay)
+                        ReDim Preserve PvBlSpecialActionCall(IntStopKeta)
 
-                        For i As Integer = IntStartKeta To IntStoppKeta
-                            PvBlSpacialActionCall(i) = True
+                        For i As Integer = IntStartKeta To IntStopKeta
+                            PvBlSpecialActionCall(i) = True
                         Next
                     Else
-                        IntStoppKeta = Len(PvStrSoundPlay)
-                        ReDim Preserve PvBlSpacialActionCall(IntStoppKeta)
+                        IntStopKeta = Len(PvStrSoundPlay)
+                        ReDim Preserve PvBlSpecialActionCall(IntStopKeta)
                         PvStrSoundPlay = PvStrSoundPlay + "?" + ArrStrDvStationCall(k) + "/" + ArrStrDvStationLinked(k)
                     End If
                     TimerSepWord.Enabled = True
@@ -777,26 +777,26 @@ Private Shared Function mciSendString(ByVal command As String, ByVal buffer As S
     End Sub
 
     Private Sub ButtonShowDashboard_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ButtonShowDashboard.Click
-        Dim StrIndexCode As Integer
-        StrIndexCode = InStr(ComboBoxUrlLists.Text, "?show=repeaters")
+        Dim IntIndexShow As Integer
+        IntIndexShow = InStr(ComboBoxUrlLists.Text, "?show=repeaters")
         ' InStr is 1-based, so a match at position 31 keeps the first 30 characters. Without
         ' "?show=repeaters" in the text, InStr returns 0 and Start's message is shown instead.
-        If StrIndexCode = 0 Then
+        If IntIndexShow = 0 Then
             MsgBox("Please Copy From URL[Repeaters / Nodes(*)]", MsgBoxStyle.Exclamation, "Error")
             Exit Sub
         End If
-        Dim StrSeparateUrl As String = ComboBoxUrlLists.Text.Substring(0, StrIndexCode - 1)
+        Dim StrSeparateUrl As String = ComboBoxUrlLists.Text.Substring(0, IntIndexShow - 1)
         PvOpenUrlInBrowser(StrSeparateUrl)
     End Sub
 
     Private Sub ButtonShowReflectorlists_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ButtonShowReflectorlists.Click
-        Dim StrIndexCode As Integer
-        StrIndexCode = InStr(ComboBoxUrlLists.Text, "?show=repeaters")
-        If StrIndexCode = 0 Then
+        Dim IntIndexShow As Integer
+        IntIndexShow = InStr(ComboBoxUrlLists.Text, "?show=repeaters")
+        If IntIndexShow = 0 Then
             MsgBox("Please Copy From URL[Repeaters / Nodes(*)]", MsgBoxStyle.Exclamation, "Error")
             Exit Sub
         End If
-        Dim StrSeparateUrl As String = ComboBoxUrlLists.Text.Substring(0, StrIndexCode - 1)
+        Dim StrSeparateUrl As String = ComboBoxUrlLists.Text.Substring(0, IntIndexShow - 1)
         PvOpenUrlInBrowser(StrSeparateUrl + "?show=reflectors")
     End Sub
 
@@ -945,7 +945,7 @@ Private Shared Function mciSendString(ByVal command As String, ByVal buffer As S
                     PvStrFilePath(0) = ""
                     ReDim PvStrAliasName(0)
                     PvStrAliasName(0) = ""
-                    ReDim PvBlSpacialActionCall(0)
+                    ReDim PvBlSpecialActionCall(0)
                     PvIntCountPlayNumber = 0
                     TimerAuthorPicture.Enabled = False
                     MenuStrip1.BackColor = Color.WhiteSmoke
@@ -962,8 +962,8 @@ Private Shared Function mciSendString(ByVal command As String, ByVal buffer As S
                     TimerBlink.Enabled = False
                 End If
             Else
-                If PvBlSpacialActionCall(0) = True Then
-                    PvBlSpacialActionCall(0) = False
+                If PvBlSpecialActionCall(0) = True Then
+                    PvBlSpecialActionCall(0) = False
                     PvIntCountPlayNumber += 1
                 End If
                 Dim Command As String
@@ -993,7 +993,7 @@ Private Shared Function mciSendString(ByVal command As String, ByVal buffer As S
                     PvStrFilePath(0) = ""
                     ReDim PvStrAliasName(0)
                     PvStrAliasName(0) = ""
-                    ReDim PvBlSpacialActionCall(0)
+                    ReDim PvBlSpecialActionCall(0)
                     PvIntCountPlayNumber = 0
                     TimerAuthorPicture.Enabled = False
                     MenuStrip1.BackColor = Color.WhiteSmoke
@@ -1010,8 +1010,8 @@ Private Shared Function mciSendString(ByVal command As String, ByVal buffer As S
                     TimerBlink.Enabled = False
                 End If
             Else
-                If PvBlSpacialActionCall(PvIntCountPlayNumber) = True Then
-                    PvBlSpacialActionCall(PvIntCountPlayNumber) = False
+                If PvBlSpecialActionCall(PvIntCountPlayNumber) = True Then
+                    PvBlSpecialActionCall(PvIntCountPlayNumber) = False
                     PvIntCountPlayNumber += 1
                 End If
                 Dim Command As String
@@ -1039,7 +1039,7 @@ Private Shared Function mciSendString(ByVal command As String, ByVal buffer As S
                     PvStrFilePath(0) = ""
                     ReDim PvStrAliasName(0)
                     PvStrAliasName(0) = ""
-                    ReDim PvBlSpacialActionCall(0)
+                    ReDim PvBlSpecialActionCall(0)
                     PvIntCountPlayNumber = 0
                     TimerAuthorPicture.Enabled = False
                     MenuStrip1.BackColor = Color.WhiteSmoke
@@ -1057,8 +1057,8 @@ Private Shared Function mciSendString(ByVal command As String, ByVal buffer As S
 
                 End If
             Else
-                If PvBlSpacialActionCall(PvIntCountPlayNumber) = True Then
-                    PvBlSpacialActionCall(PvIntCountPlayNumber) = False
+                If PvBlSpecialActionCall(PvIntCountPlayNumber) = True Then
+                    PvBlSpecialActionCall(PvIntCountPlayNumber) = False
                 End If
                 Dim Command As String
                 Command = "close " + PvStrAliasName(PvIntSoundStartStop)
@@ -1072,7 +1072,7 @@ Private Shared Function mciSendString(ByVal command As String, ByVal buffer As S
                 PvStrFilePath(0) = ""
                 ReDim PvStrAliasName(0)
                 PvStrAliasName(0) = ""
-                ReDim PvBlSpacialActionCall(0)
+                ReDim PvBlSpecialActionCall(0)
                 PvIntCountPlayNumber = 0
                 TimerAuthorPicture.Enabled = False
                 MenuStrip1.BackColor = Color.WhiteSmoke
@@ -1200,7 +1200,7 @@ Private Shared Function mciSendString(ByVal command As String, ByVal buffer As S
         If PvStrPlayFilePath = "" And PvStrPlayAliasName = "" Then
             Dim CallRelayCount As Integer
             Dim NumPvLoopCount As Integer
-            If PvBlSpacialActionCall(0) = True Then
+            If PvBlSpecialActionCall(0) = True Then
                 TimerAuthorPicture.Enabled = True
                 PvIntCountPlayNumber += 1
             End If
@@ -1242,7 +1242,7 @@ Private Shared Function mciSendString(ByVal command As String, ByVal buffer As S
         ElseIf PvStrPlayFilePath <> "" And PvStrPlayAliasName <> "" Then
             Dim CallRelayCount As Integer
             Dim NumPvLoopCount As Integer
-            If PvBlSpacialActionCall(PvIntCountPlayNumber) = True Then
+            If PvBlSpecialActionCall(PvIntCountPlayNumber) = True Then
                 PvIntCountPlayNumber += 1
             End If
 
@@ -1328,9 +1328,9 @@ Private Shared Function mciSendString(ByVal command As String, ByVal buffer As S
         If ComboBoxXlxName.Text = "" Or ComboBoxUrlLists.Text = "" Then
             MsgBox("URL or Name is Empty.", MsgBoxStyle.Exclamation, "Error")
         Else
-            Dim MsgBox1 As MsgBoxResult
-            MsgBox1 = MsgBox("Is This URL Delete OK?", MsgBoxStyle.Exclamation + MsgBoxStyle.YesNo, "Delete URL?")
-            If MsgBox1 = MsgBoxResult.Yes Then
+            Dim MsgBoxAnswer As MsgBoxResult
+            MsgBoxAnswer = MsgBox("Is This URL Delete OK?", MsgBoxStyle.Exclamation + MsgBoxStyle.YesNo, "Delete URL?")
+            If MsgBoxAnswer = MsgBoxResult.Yes Then
                 ' The URL is taken before the name is removed, because removing the selected name
                 ' may move the selection of both lists.
                 Dim ObjSelectedUrl As Object = ComboBoxUrlLists.SelectedItem
@@ -1540,12 +1540,12 @@ Private Shared Function mciSendString(ByVal command As String, ByVal buffer As S
     ''' stops at the third tick.
     ''' </summary>
     Private Sub TimerCountPastStart_Tick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles TimerCountPastStart.Tick
-        Dim IntPvHoursCount As Integer = NumericUpDownLastMinutes.Value
-        If IntPvHoursCount > 0 Then
-            IntPvHoursCount = IntPvHoursCount - 1
-            NumericUpDownLastMinutes.Value = IntPvHoursCount
-            If IntPvHoursCount = 0 Then
-                NumericUpDownLastMinutes.Value = IntPvHoursCount
+        Dim IntPvMinutesCount As Integer = NumericUpDownLastMinutes.Value
+        If IntPvMinutesCount > 0 Then
+            IntPvMinutesCount = IntPvMinutesCount - 1
+            NumericUpDownLastMinutes.Value = IntPvMinutesCount
+            If IntPvMinutesCount = 0 Then
+                NumericUpDownLastMinutes.Value = IntPvMinutesCount
                 RadioButtonLoginWatcherStop.Checked = True
             End If
         End If
