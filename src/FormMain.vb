@@ -36,7 +36,7 @@ Private Shared Function mciSendString(ByVal command As String, ByVal buffer As S
     Const StrSaveUrlOptionPath As String = "\url.ini"
     Const StrSaveMainOptionsPath As String = "\settings.ini"
     ''' <summary>
-    ''' The Like tests in TimerLoginWatcher_Tick use this same text as a callsign prefix.
+    ''' Callsign prefix of the calls whose sequence flashes the strips and shows the author picture.
     ''' </summary>
     Const SP_ACTION_CALLSIGN As String = "BRAMEVIK"
     Const SOUND_WELCOME As String = "WelcomeSound"
@@ -591,7 +591,7 @@ Private Shared Function mciSendString(ByVal command As String, ByVal buffer As S
                     ' the new length. From an empty string, "?" + a 9-character call + "/A" makes
                     ' 12 characters and sets flags 0 to 12. Flag 0 is what starts
                     ' TimerAuthorPicture when playback begins.
-                    If ArrStrDvStationCall(k) Like "BRAMEVIK*" Then
+                    If ArrStrDvStationCall(k) Like SP_ACTION_CALLSIGN & "*" Then
                         If ArrStrDvStationLinked(k) = Nothing Then
                             ' Only these calls get "+" for an empty link, which maps to None.wav
                             ' and then Connected.wav. Other calls with no link end in "/".
@@ -682,7 +682,7 @@ Private Shared Function mciSendString(ByVal command As String, ByVal buffer As S
                     IntStartKeta = Len(PvStrSoundPlay)
                     ReDim Preserve PvBlSpecialActionCall(IntStartKeta)
 
-                    If ArrStrDvStationCall(k) Like "BRAMEVIK*" Then
+                    If ArrStrDvStationCall(k) Like SP_ACTION_CALLSIGN & "*" Then
                         If ArrStrDvStationLinked(k) = Nothing Then
                             PvStrSoundPlay = PvStrSoundPlay + "?" + ArrStrDvStationCall(k) + "/+"
                         ElseIf ArrStrDvStationLinked(k) <> Nothing Then
