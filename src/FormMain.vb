@@ -472,7 +472,7 @@ Private Shared Function mciSendString(ByVal command As String, ByVal buffer As S
                             ' dashboard's column order shifts every field. If an offset runs past the
                             ' collection, the swallowed exception leaves that station counted but
                             ' with its later fields Nothing.
-                            ArrStrDvStationCall(IntDvStationCount) = TdElementCollection(NumPvLoopRelay + 2).InnerText     'MasterNumber
+                            ArrStrDvStationCall(IntDvStationCount) = TdElementCollection(NumPvLoopRelay + 2).InnerText     'DV Station
                             ArrStrDvStationLinkedFor(IntDvStationCount) = TdElementCollection(NumPvLoopRelay + 5).InnerText    'Linked for
                             ArrStrDvStationLinked(IntDvStationCount) = TdElementCollection(NumPvLoopRelay + 7).InnerText   'Linked Module
                             ArrStrDvStationModule(IntDvStationCount) = TdElementCollection(NumPvLoopRelay + 8).InnerText   'None item
@@ -483,7 +483,7 @@ Private Shared Function mciSendString(ByVal command As String, ByVal buffer As S
                             ReDim Preserve ArrStrDvStationLinkedFor(IntDvStationCount)
                             ReDim Preserve ArrStrDvStationLinked(IntDvStationCount)
                             ReDim Preserve ArrStrDvStationModule(IntDvStationCount)
-                            ArrStrDvStationCall(IntDvStationCount) = TdElementCollection(NumPvLoopRelay + 2).InnerText     'MasterNumber
+                            ArrStrDvStationCall(IntDvStationCount) = TdElementCollection(NumPvLoopRelay + 2).InnerText     'DV Station
                             ArrStrDvStationLinkedFor(IntDvStationCount) = TdElementCollection(NumPvLoopRelay + 5).InnerText    'Linked for
                             ArrStrDvStationLinked(IntDvStationCount) = TdElementCollection(NumPvLoopRelay + 7).InnerText   'Linked Module
                             ArrStrDvStationModule(IntDvStationCount) = TdElementCollection(NumPvLoopRelay + 8).InnerText   'None item
@@ -506,7 +506,7 @@ Private Shared Function mciSendString(ByVal command As String, ByVal buffer As S
             DataGridViewLoginWatcher.Rows.Clear()
             ' Arrays are 1-based and grid rows 0-based, so station i goes to row i - 1. Cell 0 is
             ' left to the "New" image column.
-            For i As Integer = 1 To IntDvStationCount   'numPvNoloop
+            For i As Integer = 1 To IntDvStationCount
                 DataGridViewLoginWatcher.Rows.Add()
                 DataGridViewLoginWatcher.Rows(i - 1).Cells(1).Value = ArrStrDvStationCall(i)
                 DataGridViewLoginWatcher.Rows(i - 1).Cells(2).Value = ArrStrDvStationLinkedFor(i)
@@ -545,7 +545,7 @@ Private Shared Function mciSendString(ByVal command As String, ByVal buffer As S
                 PvBlBLinkDvStation(k) = True
             Next
             DataGridViewLoginWatcher.Rows.Clear()
-            For i As Integer = 1 To IntDvStationCount   'numPvNoloop
+            For i As Integer = 1 To IntDvStationCount
                 DataGridViewLoginWatcher.Rows.Add()
                 DataGridViewLoginWatcher.Rows(i - 1).Cells(1).Value = ArrStrDvStationCall(i)
                 DataGridViewLoginWatcher.Rows(i - 1).Cells(2).Value = ArrStrDvStationLinkedFor(i)
@@ -648,7 +648,7 @@ Private Shared Function mciSendString(ByVal command As String, ByVal buffer As S
                 Next
             Next
             DataGridViewLoginWatcher.Rows.Clear()
-            For i As Integer = 1 To IntDvStationCount   'numPvNoloop
+            For i As Integer = 1 To IntDvStationCount
                 DataGridViewLoginWatcher.Rows.Add()
                 DataGridViewLoginWatcher.Rows(i - 1).Cells(1).Value = ArrStrDvStationCall(i)
                 DataGridViewLoginWatcher.Rows(i - 1).Cells(2).Value = ArrStrDvStationLinkedFor(i)
@@ -1235,7 +1235,7 @@ Private Shared Function mciSendString(ByVal command As String, ByVal buffer As S
                     If PvBlBLinkDvStation(NumPvLoopCount) = True Then
                         DataGridViewLoginWatcher.Rows(NumPvLoopCount - 1).Cells(0).Value = My.Resources.pic_new
                     End If
-                Next '{numPvNoloop}
+                Next
             End If
             TimerPlaySound.Enabled = False
 
